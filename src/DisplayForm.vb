@@ -13,6 +13,16 @@ Partial Public Class DisplayForm
         SetLocation()
     End Sub
 
+    ''' <summary>
+    ''' Keeps the display at the same offset over the phone image as MainForm_MouseMove does, and
+    ''' shows it, since the designer starts it at Opacity 0.
+    ''' </summary>
+    Private Sub SetLocation()
+        NewLoc = New Point(MainForm.Location.X + 16, MainForm.Location.Y + 59)
+        Me.Location = NewLoc
+        Me.Opacity = 1.0R
+    End Sub
+
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Application.Exit()
     End Sub
