@@ -145,7 +145,7 @@ Namespace FileNfo
 
                     i = 0
 
-                    Do While i <= vTagLen
+                    Do While i < vTagLen
                         '#Frame Header
                         Name = ID3V2_Helper.GetArrayPart(bTag, i, vFrameSize)
                         vSz = ID3V2_Helper.CalculateArrayPart(bTag, i, vFrameSize)
@@ -414,7 +414,7 @@ Namespace FileNfo
                 Next
 
                 If i > 2 Then
-                    vTmp = ID3V2_Helper.GetArrayPartB(InBytes, 0, i - 1)
+                    vTmp = ID3V2_Helper.GetArrayPartB(InBytes, 0, i)
                     Desc = ID3V2_Helper.GetText(vTmp, -1)
                 End If
 
@@ -476,12 +476,12 @@ Namespace FileNfo
                     LanguageISO = "eng"
                 End If
 
-                For j = 0 To InBytes.Length - 1
+                For j = 1 To InBytes.Length - 1
                     'Get Language code (ISO not gettable)
-                    If j < 3 And LanguageISO.Length < 4 Then
+                    If j < 4 And LanguageISO.Length < 4 Then
                         LanguageISO += Chr(InBytes(j))
                         Continue For
-                    ElseIf FoundLangISO Then
+                    ElseIf Not FoundLangISO Then
                         If InBytes(j) = 0 Then
                             FoundLangISO = True
                             Continue For
