@@ -51,8 +51,7 @@ Namespace AxWMPLib
                     vMedia = New WMPLib.PlayerMedia(value, file.Properties.Duration.TotalSeconds)
                 End Using
                 vURL = value
-                clock.Reset()
-                startPosition = 0
+                Halt(0)
                 SetState(WMPLib.WMPPlayState.wmppsReady)
                 Play()
             End Set
