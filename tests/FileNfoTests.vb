@@ -4,13 +4,8 @@ Imports CalreTor
 Imports CalreTor.FileNfo
 
 Public Class FileNfoTests
-    Implements IDisposable
+    Inherits FolderTests
 
-    Private ReadOnly folder As String = NewFolder()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(folder, True)
-    End Sub
 
     Private Function Save(ByVal ParamArray parts As Byte()()) As String
         Dim file = Path.Combine(folder, Path.GetRandomFileName())

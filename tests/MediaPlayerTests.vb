@@ -2,14 +2,9 @@ Imports System.IO
 Imports WMPLib
 
 Public Class MediaPlayerTests
-    Implements IDisposable
+    Inherits FolderTests
 
     Private ReadOnly video As CalreTor.MediaPlayer = Open(Of CalreTor.MediaPlayer)(Forms.DisplayForm.pbVideo)
-    Private ReadOnly folder As String = NewFolder()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(folder, True)
-    End Sub
 
     ''' <summary>
     ''' Clicks Open and picks the files in its dialog, as a user types their names and presses Open.

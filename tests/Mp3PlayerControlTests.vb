@@ -2,14 +2,9 @@ Imports System.IO
 Imports WMPLib
 
 Public Class Mp3PlayerControlTests
-    Implements IDisposable
+    Inherits FolderTests
 
     Private ReadOnly music As CalreTor.Mp3PlayerControl = Open(Of CalreTor.Mp3PlayerControl)(Forms.DisplayForm.pbMusic)
-    Private ReadOnly folder As String = NewFolder()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(folder, True)
-    End Sub
 
     ''' <summary>
     ''' What Add Folder does once its dialog has named the folder.

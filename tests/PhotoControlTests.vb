@@ -4,18 +4,13 @@ Imports System.IO
 Imports Microsoft.Win32
 
 Public Class PhotoControlTests
-    Implements IDisposable
+    Inherits FolderTests
 
     Private ReadOnly photos As CalreTor.PhotoControl = Open(Of CalreTor.PhotoControl)(Forms.DisplayForm.pbPictures)
-    Private ReadOnly folder As String = NewFolder()
     Private loads As Integer
 
     Public Sub New()
         AddHandler photos.pbMain.LoadCompleted, Sub() loads += 1
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(folder, True)
     End Sub
 
     ''' <summary>

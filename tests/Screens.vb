@@ -66,10 +66,22 @@ Module Screens
         Loop
     End Sub
 
-    Public Function NewFolder() As String
-        Dim folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
-        Return folder
-    End Function
-
 End Module
+
+''' <summary>
+''' A test with a folder of its own for the files it makes, deleted after it.
+''' </summary>
+Public MustInherit Class FolderTests
+    Implements IDisposable
+
+    Protected ReadOnly folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Protected Sub New()
+        Directory.CreateDirectory(folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(folder, True)
+    End Sub
+
+End Class
