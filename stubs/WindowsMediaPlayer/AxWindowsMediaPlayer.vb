@@ -1,7 +1,8 @@
 ' Stand-in for the Windows Media Player ActiveX control, which is COM and not to be had here.
 ' It holds only the members that MediaPlayer and Mp3PlayerControl call. A renderer is not rebuilt:
 ' it plays no sound and draws no picture, but it opens the file (its length is read through
-' TagLibSharp), keeps the play state, runs the position with the clock and ends the media.
+' TagLibSharp, and is unknown where TagLibSharp cannot read it), keeps the play state, runs the
+' position with the clock and ends the media.
 Imports System.ComponentModel
 
 Namespace AxWMPLib
@@ -24,6 +25,8 @@ Namespace AxWMPLib
         Private vURL As String = ""
         Private vState As WMPLib.WMPPlayState = WMPLib.WMPPlayState.wmppsStopped
         Private vMedia As WMPLib.PlayerMedia
+        ' Where the position ends: the media's duration, or never for a length that is unknown.
+        Private length As Double
         ' The position is startPosition plus the time the clock has run since it was last started.
         Private startPosition As Double
         Private ReadOnly clock As New Stopwatch
@@ -40,16 +43,25 @@ Namespace AxWMPLib
 
         ''' <summary>
         ''' Opens the file and starts playing it, as the real control does by default: Ready, then
-        ''' Playing.
+        ''' Playing. A file whose length TagLibSharp cannot read reports a duration of 0, as the
+        ''' real control does before it knows one, and plays without end.
         ''' </summary>
         Public Property URL As String
             Get
                 Return vURL
             End Get
             Set(ByVal value As String)
-                Using file As TagLib.File = TagLib.File.Create(value)
-                    vMedia = New WMPLib.PlayerMedia(value, file.Properties.Duration.TotalSeconds)
-                End Using
+                Dim duration As Double = 0
+                length = Double.PositiveInfinity
+                Try
+                    Using file As TagLib.File = TagLib.File.Create(value)
+                        duration = file.Properties.Duration.TotalSeconds
+                        length = duration
+                    End Using
+                Catch ex As TagLib.UnsupportedFormatException
+                Catch ex As TagLib.CorruptFileException
+                End Try
+                vMedia = New WMPLib.PlayerMedia(value, duration)
                 vURL = value
                 Halt(0)
                 SetState(WMPLib.WMPPlayState.wmppsReady)
@@ -72,11 +84,11 @@ Namespace AxWMPLib
         Friend Property Position As Double
             Get
                 If vMedia Is Nothing Then Return 0
-                Return Math.Min(startPosition + clock.Elapsed.TotalSeconds, vMedia.duration)
+                Return Math.Min(startPosition + clock.Elapsed.TotalSeconds, length)
             End Get
             Set(ByVal value As Double)
                 If vMedia Is Nothing Then Return
-                startPosition = Math.Max(0, Math.Min(value, vMedia.duration))
+                startPosition = Math.Max(0, Math.Min(value, length))
                 If clock.IsRunning Then clock.Restart() Else clock.Reset()
             End Set
         End Property
@@ -84,7 +96,7 @@ Namespace AxWMPLib
         Friend Sub Play()
             If vMedia Is Nothing OrElse vState = WMPLib.WMPPlayState.wmppsPlaying Then Return
             ' Played again after its end, the media starts over.
-            If Position >= vMedia.duration Then Position = 0
+            If Position >= length Then Position = 0
             clock.Start()
             endTimer.Start()
             SetState(WMPLib.WMPPlayState.wmppsPlaying)
@@ -109,8 +121,8 @@ Namespace AxWMPLib
         End Sub
 
         Private Sub endTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles endTimer.Tick
-            If Position < vMedia.duration Then Return
-            Halt(vMedia.duration)
+            If Position < length Then Return
+            Halt(length)
             SetState(WMPLib.WMPPlayState.wmppsMediaEnded)
         End Sub
 

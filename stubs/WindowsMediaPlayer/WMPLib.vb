@@ -46,7 +46,7 @@ Namespace WMPLib
         End Sub
 
         ''' <summary>
-        ''' In seconds; a value set is kept within 0 and the duration.
+        ''' In seconds; a value set is kept within 0 and the duration, where the length is known.
         ''' </summary>
         Public Property currentPosition As Double
             Get
