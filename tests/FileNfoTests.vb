@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Net
 Imports System.Text
 Imports CalreTor
 Imports CalreTor.FileNfo
@@ -25,9 +26,11 @@ Public Class FileNfoTests
     End Function
 
     ''' <summary>
-    ''' An ID3v2 frame with no flags; its size is synchsafe from version 4 on.
+    ''' An ID3v2 frame with no flags; its size is synchsafe from version 4 on. Version 2 frames have a
+    ''' three-byte size and no flags.
     ''' </summary>
     Private Shared Function Frame(ByVal major As Byte, ByVal id As String, ByVal body As Byte()) As Byte()
+        If major = 2 Then Return Latin(id).Concat(Size(body.Length, False).Skip(1)).Concat(body).ToArray()
         Return Latin(id).Concat(Size(body.Length, major >= 4)).Concat({CByte(0), CByte(0)}).Concat(body).ToArray()
     End Function
 
@@ -42,10 +45,11 @@ Public Class FileNfoTests
     End Function
 
     <Theory>
-    <InlineData(&HFB, &H90, &H44, 1, 3, 128, 44100, FileNfo.Mp3.ChannelModes.JointStereo)>
-    <InlineData(&HF3, &H84, &HC0, 2, 3, 64, 24000, FileNfo.Mp3.ChannelModes.SingleMono)>
-    <InlineData(&HFB, &HF0, &H0, 1, 3, -2, 44100, FileNfo.Mp3.ChannelModes.Stereo)>
-    Public Sub Mp3ReadsTheHeaderAfterTheID3V2Tag(ByVal b1 As Byte, ByVal b2 As Byte, ByVal b3 As Byte, ByVal major As Integer, ByVal layer As Integer, ByVal bitRate As Integer, ByVal samplingRate As Integer, ByVal mode As FileNfo.Mp3.ChannelModes)
+    <InlineData(&HFB, &H90, &H44, 1, 3, 128, 44100, FileNfo.Mp3.ChannelModes.JointStereo, 0)>
+    <InlineData(&HFB, &H90, &H64, 1, 3, 128, 44100, FileNfo.Mp3.ChannelModes.JointStereo, FileNfo.Mp3.ChannelModesExtensionL3.MsStereo)>
+    <InlineData(&HF3, &H84, &HC0, 2, 3, 64, 24000, FileNfo.Mp3.ChannelModes.SingleMono, 0)>
+    <InlineData(&HFB, &HF0, &H0, 1, 3, -2, 44100, FileNfo.Mp3.ChannelModes.Stereo, 0)>
+    Public Sub Mp3ReadsTheHeaderAfterTheID3V2Tag(ByVal b1 As Byte, ByVal b2 As Byte, ByVal b3 As Byte, ByVal major As Integer, ByVal layer As Integer, ByVal bitRate As Integer, ByVal samplingRate As Integer, ByVal mode As FileNfo.Mp3.ChannelModes, ByVal extension As Byte)
         Dim header = {CByte(&HFF), b1, b2, b3}.Concat(New Byte(412) {}).ToArray()
         Dim mp3 As New FileNfo.Mp3(Save(Tag(3, 10, Frame(3, "TIT2", Text("Song"))), header))
 
@@ -55,6 +59,7 @@ Public Class FileNfoTests
         Assert.Equal(bitRate, mp3.BitRate)
         Assert.Equal(samplingRate, mp3.SamplingRate)
         Assert.Equal(mode, mp3.ChannelMode)
+        Assert.Equal(extension, mp3.ChannelModeExtension)
         Assert.False(mp3.Protection)
     End Sub
 
@@ -74,11 +79,12 @@ Public Class FileNfoTests
     End Sub
 
     <Theory>
-    <InlineData(3)>
-    <InlineData(4)>
-    Public Sub ID3V2ReadsTextFramesAndWhereTheAudioStarts(ByVal major As Byte)
-        Dim title = New String("t"c, 200)
-        Dim tagBytes = Tag(major, 10, Frame(major, "TIT2", Text(title)), Frame(major, "TPE1", Text("Band")))
+    <InlineData(2, "TT2", "TP1")>
+    <InlineData(3, "TIT2", "TPE1")>
+    <InlineData(4, "TIT2", "TPE1")>
+    Public Sub ID3V2ReadsTextFramesAndWhereTheAudioStarts(ByVal major As Byte, ByVal titleFrame As String, ByVal artistFrame As String)
+        Dim title = New String("t"c, 300)
+        Dim tagBytes = Tag(major, 10, Frame(major, titleFrame, Text(title)), Frame(major, artistFrame, Text("Band")))
         Dim id3 As New ID3V2(Save(tagBytes, New Byte(99) {}))
 
         Assert.True(id3.HasTag)
@@ -88,21 +94,74 @@ Public Class FileNfoTests
         Assert.Equal(tagBytes.Length, id3.Mp3Start)
     End Sub
 
-    <Fact>
-    Public Sub ID3V2ReadsAUtf16Frame()
-        Dim body = {CByte(1)}.Concat(Encoding.Unicode.GetPreamble()).Concat(Encoding.Unicode.GetBytes("Ünïcode")).ToArray()
+    <Theory>
+    <InlineData(0, "iso-8859-1", False)>
+    <InlineData(1, "utf-16", True)>
+    <InlineData(1, "utf-16BE", True)>
+    <InlineData(2, "utf-16BE", False)>
+    Public Sub ID3V2DecodesEachTextEncoding(ByVal encodingByte As Byte, ByVal name As String, ByVal marked As Boolean)
+        Dim coding = Encoding.GetEncoding(name)
+        Dim body = {encodingByte}.Concat(If(marked, coding.GetPreamble(), New Byte() {})).Concat(coding.GetBytes("Ünïcode")).ToArray()
         Dim id3 As New ID3V2(Save(Tag(3, 10, Frame(3, "TIT2", body))))
 
-        Assert.Equal("Ünïcode", id3.TextProperties("Title").TrimStart(ChrW(&HFEFF)))
+        Assert.Equal("Ünïcode", id3.TextProperties("Title"))
+    End Sub
+
+    Private Shared Function Picture(ByVal mime As String, ByVal description As String, ByVal data As Byte()) As Byte()
+        Return {CByte(0)}.Concat(Latin(mime)).Concat({CByte(0), CByte(3)}).Concat(Latin(description)).Concat({CByte(0)}).Concat(data).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ID3V2KeepsAPictureUnderItsDescriptionAndFetchesALinkFromTheWebOnly()
+        Dim image As Byte() = {137, 80, 78, 71}
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim web = $"http://127.0.0.1:{CType(probe.LocalEndpoint, IPEndPoint).Port}/"
+        probe.Stop()
+        Using server As New HttpListener
+            server.Prefixes.Add(web)
+            server.Start()
+            server.BeginGetContext(Sub(request)
+                                       Dim response = server.EndGetContext(request).Response
+                                       response.OutputStream.Write(image, 0, image.Length)
+                                       response.Close()
+                                   End Sub, Nothing)
+            Dim pictures = {Frame(3, "APIC", Picture("image/png", "Cover", image)),
+                            Frame(3, "APIC", Picture("-->", "Web", Latin(web & "cover.png"))),
+                            Frame(3, "APIC", Picture("-->", "Local", Latin(New Uri(Save(image)).AbsoluteUri)))}
+            Dim id3 As New ID3V2(Save(Tag(3, 10, pictures)))
+
+            Assert.Equal(image, id3.BinaryProperties("Cover"))
+            Assert.Equal(image, id3.BinaryProperties("Web"))
+            Assert.Null(id3.BinaryProperties("Local"))
+        End Using
     End Sub
 
     <Fact>
-    Public Sub ID3V2KeepsAPictureUnderItsDescription()
-        Dim image As Byte() = {137, 80, 78, 71}
-        Dim body = {CByte(0)}.Concat(Latin("image/png")).Concat({CByte(0), CByte(3)}).Concat(Latin("Cover")).Concat({CByte(0)}).Concat(image).ToArray()
-        Dim id3 As New ID3V2(Save(Tag(3, 10, Frame(3, "APIC", body))))
+    Public Sub ID3V2UndoesTheUnsynchronisationOfATag()
+        Dim image As Byte() = {255, 216, 255, 224}
+        Dim bytes = Tag(3, 10, Frame(3, "APIC", Picture("image/jpeg", "Cover", image))).ToList()
+        ' The flag, and the zero byte that unsynchronisation puts between FF and E0, in place of one
+        ' byte of padding.
+        bytes(5) = &H80
+        bytes.Insert(bytes.LastIndexOf(224), 0)
+        bytes.RemoveAt(bytes.Count - 1)
+        Dim id3 As New ID3V2(Save(bytes.ToArray()))
 
         Assert.Equal(image, id3.BinaryProperties("Cover"))
+    End Sub
+
+    <Theory>
+    <InlineData(3)>
+    <InlineData(4)>
+    Public Sub ID3V2SkipsAnExtendedHeader(ByVal major As Byte)
+        ' Version 3 counts the six bytes after the size; version 4 counts the size bytes too.
+        Dim extended = If(major = 3, New Byte() {0, 0, 0, 6, 0, 0, 0, 0, 0, 0}, New Byte() {0, 0, 0, 6, 1, 0})
+        Dim tagBytes = Tag(major, 0, extended, Frame(major, "TIT2", Text("Song")))
+        tagBytes(5) = &H40
+        Dim id3 As New ID3V2(Save(tagBytes, New Byte(99) {}))
+
+        Assert.Equal("Song", id3.TextProperties("Title"))
     End Sub
 
     <Fact>
@@ -118,21 +177,34 @@ Public Class FileNfoTests
     End Sub
 
     <Fact>
-    Public Sub ID3V2KeepsAUserLinkUnderItsDescription()
+    Public Sub ID3V2KeepsAUserLinkUnderItsDescriptionAndAnotherUnderItsName()
         Dim body = Text("Home").Concat({CByte(0)}).Concat(Latin("http://example.org/a")).ToArray()
-        Dim id3 As New ID3V2(Save(Tag(3, 10, Frame(3, "WXXX", body))))
+        Dim id3 As New ID3V2(Save(Tag(3, 10, Frame(3, "WXXX", body), Frame(3, "WOAR", Latin("http://example.org/b")))))
 
         Assert.Equal("http://example.org/a", id3.TextProperties("Home"))
+        Assert.Equal("http://example.org/b", id3.TextProperties("Official artist URI"))
     End Sub
 
     <Fact>
     Public Sub ID3V2KeepsCommentsUnderTheirDescription()
         Dim described = Text("eng").Concat(Latin("Desc")).Concat({CByte(0)}).Concat(Latin("Nice song")).ToArray()
         Dim plain = Text("eng").Concat({CByte(0)}).Concat(Latin("Plain comment")).ToArray()
-        Dim id3 As New ID3V2(Save(Tag(3, 10, Frame(3, "COMM", described), Frame(3, "COMM", plain))))
+        Dim noLanguage = New Byte(3) {}.Concat(Latin("Other")).Concat({CByte(0)}).Concat(Latin("No language")).ToArray()
+        Dim id3 As New ID3V2(Save(Tag(3, 10, Frame(3, "COMM", described), Frame(3, "COMM", plain), Frame(3, "COMM", noLanguage))))
 
         Assert.Equal("Nice song", id3.TextProperties("Desc"))
         Assert.Equal("Plain comment", id3.TextProperties("Comments"))
+        Assert.Equal("No language", id3.TextProperties("Other"))
+    End Sub
+
+    <Fact>
+    Public Sub EachReaderClosesTheFileItOpens()
+        Dim file = Save(Tag(3, 10, Frame(3, "TIT2", Text("Song"))), {255, 251, 144, 68}, New Byte(412) {}, ID3V1("Title", "", "", "", "", 0))
+        Dim readers As Func(Of Object)() = {Function() New ID3V1(file), Function() New ID3V2(file), Function() New FileNfo.Mp3(file)}
+        For Each read In readers
+            read()
+            IO.File.Open(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+        Next
     End Sub
 
 End Class

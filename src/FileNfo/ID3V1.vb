@@ -32,13 +32,15 @@ Public Class ID3V1
     End Property
 
     ''' <summary>
-    ''' Opens the file read-only but lets other handles read and write it. Any error from opening
-    ''' the file is raised from this constructor.
+    ''' Opens the file read-only but lets other handles read and write it, and closes it once read.
+    ''' Any error from opening the file is raised from this constructor.
     ''' </summary>
     Public Sub New(ByVal FileName As String)
         vFileName = FileName
         fs = New FileStream(vFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 128)
-        Process()
+        Using fs
+            Process()
+        End Using
     End Sub
 
     ''' <summary>
@@ -92,9 +94,9 @@ Public Class ID3V1
             If sv(0) = "TAG" Then
                 For m = 0 To 6
                     ' RTrim strips trailing space padding, so a field made only of spaces is left
-                    ' out.
+                    ' out. The genre is always added, as its byte is a number, not text.
                     sv(m) = RTrim(sv(m))
-                    If sv(m).Length > 0 Then
+                    If sv(m).Length > 0 Or m = 6 Then
                         Dim sp As New String(CType("", Char()))
                         Dim sd As New String(CType("", Char()))
                         Select Case m
@@ -110,9 +112,8 @@ Public Class ID3V1
                                 sp = "Comment"
                             Case 6
                                 sp = "Genre"
-                                ' The genre name comes from the raw byte. sv(6) only decides
-                                ' whether the key is added, so a genre byte of 0 adds no Genre
-                                ' entry, and an unlisted byte adds Genre with "".
+                                ' The genre name comes from the raw byte, so an unlisted byte
+                                ' adds Genre with "".
                                 sd = GetGenreFromID(buffer(127)) 'Genre_Int is optional and not used here
                             Case 0
                                 ' The Tag entry is always added when the marker matches, so the

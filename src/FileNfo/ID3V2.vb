@@ -72,7 +72,9 @@ Namespace FileNfo
         Public Sub New(FileName As String)
             vFileName = FileName
             fs = New FileStream(vFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-            Process()
+            Using fs
+                Process()
+            End Using
         End Sub
 
         Public Sub New(ByRef FileObject As FileStream)
@@ -100,7 +102,7 @@ Namespace FileNfo
                 vMajor = bTmp(3)
                 vMinor = bTmp(4)
                 vFrameSize = IIf(vMajor > &H2, 4, 3)
-                vFrameSizeHeader = IIf(vMajor > &H0, 10, 6)
+                vFrameSizeHeader = IIf(vMajor > &H2, 10, 6)
                 vTagLen = ID3V2_Helper.GetSize(bTmp, &H6, 4, True)
                 vMp3Start = vTagLen + 10
                 vUnsynch = ID3V2_Helper.GetBIT(bTmp(5), 0)
@@ -145,11 +147,11 @@ Namespace FileNfo
 
                     i = 0
 
-                    Do While i < vTagLen
+                    Do While i < bTag.Length
                         '#Frame Header
                         Name = ID3V2_Helper.GetArrayPart(bTag, i, vFrameSize)
                         vSz = ID3V2_Helper.CalculateArrayPart(bTag, i, vFrameSize)
-                        sz = IIf(vMajor > &H0, ID3V2_Helper.GetSize(bTag, i + 4, 4, vMajor >= &H4), ID3V2_Helper.GetSize(bTag, i + 3, 3, True)) 'Get size of each frame.
+                        sz = IIf(vMajor > &H2, ID3V2_Helper.GetSize(bTag, i + 4, 4, vMajor >= &H4), ID3V2_Helper.GetSize(bTag, i + 3, 3, False)) 'Get size of each frame.
 
                         '#Flags
                         vFlagDeUnsynch = False
@@ -202,7 +204,7 @@ Namespace FileNfo
             Dim oPropName As String = ID3V2_Helper.GetFrameFriendlyName(FrameName)
 
             If FrameName Like "W*" Then
-                Dim WL As WebLink = New WebLink(InBytes)
+                Dim WL As WebLink = New WebLink(InBytes, FrameName Like "WXX*")
                 If WL.Description.Length > 0 Then oPropName = WL.Description
                 oStr = WL.URI.ToString
             ElseIf FrameName Like "T*" Then
@@ -296,17 +298,20 @@ Namespace FileNfo
                     If InBytes(j) = 0 Then Exit For 'Desc
                 Next
 
-                If (j - n) > 1 Then 'Desc
+                If (j - n) > 0 Then 'Desc
                     vTmp = ID3V2_Helper.GetArrayPartB(InBytes, n, j - n)
                     CorrectedEncoding = ID3V2_Helper.GetText(vTmp, eByte)
                 End If
 
                 If IsImgLink = "-->" Then 'Link
                     Try
-                        Dim mClient As WebClient = New WebClient()
-                        Dim oURI As Uri = New Uri(ID3V2_Helper.GetArrayPart(InBytes, j + 1, -1)) 'Retrieve the URL
-                        ImageData = mClient.DownloadData(oURI)
-                        IsImgLink = mClient.ResponseHeaders.Item(HttpRequestHeader.ContentType)
+                        Using mClient As WebClient = New WebClient()
+                            Dim oURI As Uri = New Uri(ID3V2_Helper.GetArrayPart(InBytes, j + 1, -1)) 'Retrieve the URL
+                            'Only a web address is fetched, never a local file or another scheme
+                            If oURI.Scheme <> Uri.UriSchemeHttp And oURI.Scheme <> Uri.UriSchemeHttps Then Throw New NotSupportedException(oURI.Scheme)
+                            ImageData = mClient.DownloadData(oURI)
+                            IsImgLink = mClient.ResponseHeaders.Item("Content-Type")
+                        End Using
 
                     Catch ex As Exception
                         ImageData = Nothing
@@ -343,17 +348,20 @@ Namespace FileNfo
                     If InBytes(j) = 0 Then Exit For 'Desc
                 Next
 
-                If (j - 5) > 1 Then 'Desc
+                If (j - 5) > 0 Then 'Desc
                     vTmp = ID3V2_Helper.GetArrayPartB(InBytes, 5, j - 5)
                     CorrectedEncoding = ID3V2_Helper.GetText(vTmp, eByte)
                 End If
 
                 If Img = "-->" Then 'Link
                     Try
-                        Dim mClient As WebClient = New WebClient()
-                        Dim oURI As Uri = New Uri(ID3V2_Helper.GetArrayPart(InBytes, j + 1, -1)) 'Retrieve the URL
-                        ImageData = mClient.DownloadData(oURI)
-                        ImgFormat = mClient.ResponseHeaders.Item(HttpRequestHeader.ContentType)
+                        Using mClient As WebClient = New WebClient()
+                            Dim oURI As Uri = New Uri(ID3V2_Helper.GetArrayPart(InBytes, j + 1, -1)) 'Retrieve the URL
+                            'Only a web address is fetched, never a local file or another scheme
+                            If oURI.Scheme <> Uri.UriSchemeHttp And oURI.Scheme <> Uri.UriSchemeHttps Then Throw New NotSupportedException(oURI.Scheme)
+                            ImageData = mClient.DownloadData(oURI)
+                            ImgFormat = mClient.ResponseHeaders.Item("Content-Type")
+                        End Using
 
                     Catch ex As Exception
                         ImageData = Nothing
@@ -404,7 +412,7 @@ Namespace FileNfo
                 End Get
             End Property
 
-            Private Sub Process(ByRef InBytes() As Byte)
+            Private Sub Process(ByRef InBytes() As Byte, ByVal UserDefined As Boolean)
                 Dim Desc As String = New String("")
                 Dim i As Integer
                 Dim vTmp() As Byte
@@ -412,6 +420,7 @@ Namespace FileNfo
                 For i = &H1 To InBytes.Length - 1
                     If InBytes(i) = 0 Then Exit For
                 Next
+                If Not UserDefined Then i = -1 'Other link frames hold the URL alone
 
                 If i > 2 Then
                     vTmp = ID3V2_Helper.GetArrayPartB(InBytes, 0, i)
@@ -430,8 +439,8 @@ Namespace FileNfo
                 Me.vDesc = Desc
             End Sub
 
-            Public Sub New(ByRef InBytes() As Byte)
-                Process(InBytes)
+            Public Sub New(ByRef InBytes() As Byte, ByVal UserDefined As Boolean)
+                Process(InBytes, UserDefined)
             End Sub
 
         End Class
@@ -478,8 +487,8 @@ Namespace FileNfo
 
                 For j = 1 To InBytes.Length - 1
                     'Get Language code (ISO not gettable)
-                    If j < 4 And LanguageISO.Length < 4 Then
-                        LanguageISO += Chr(InBytes(j))
+                    If j < 4 Then
+                        If LanguageISO.Length < 3 Then LanguageISO += Chr(InBytes(j))
                         Continue For
                     ElseIf Not FoundLangISO Then
                         If InBytes(j) = 0 Then

@@ -47,22 +47,26 @@ Friend Module ID3V2_Helper
     Friend Function GetText(ByRef InBytes() As Byte, Optional ByVal EncodingByte As Integer = -1) As String
         Dim UTF8Encoder As New System.Text.UTF8Encoding
         Dim UniCodeEncoder As New System.Text.UnicodeEncoding
-        ' ASCIIEncoding turns every byte above 127 into '?'.
-        Dim ANSIEncoder As New System.Text.ASCIIEncoding
+        ' Encoding 0 is ISO-8859-1, whose bytes are the first 256 characters.
+        Dim ANSIEncoder As System.Text.Encoding = System.Text.Encoding.GetEncoding("iso-8859-1")
+        ' InBytes(0) is read only when no EncodingByte is passed; an empty array then gives "".
+        Dim TextEncoding As Integer = If(EncodingByte > -1, EncodingByte, If(InBytes.Length > 0, InBytes(0), 0))
 
-        ' IIf evaluates both arguments, so InBytes(0) is read even when EncodingByte is passed,
-        ' and an empty array throws IndexOutOfRangeException.
-        Select Case CInt(IIf(EncodingByte = -1, CInt(InBytes(0)), EncodingByte))
+        Select Case TextEncoding
             Case 0
                 If EncodingByte > -1 Then Return ANSIEncoder.GetString(InBytes)
                 Return ANSIEncoder.GetString(GetArrayPartB(InBytes, 1))
             Case 1, 2
-                If EncodingByte > -1 Then Return UniCodeEncoder.GetString(InBytes)
-                Return UniCodeEncoder.GetString(GetArrayPartB(InBytes, 1))
+                Dim Body() As Byte = InBytes
+                If EncodingByte = -1 Then Body = GetArrayPartB(InBytes, 1)
+                ' Encoding 2 is big-endian, and so is encoding 1 behind the byte order mark FE FF; the
+                ' mark itself is not part of the text.
+                If TextEncoding = 2 Or (Body.Length > 1 AndAlso Body(0) = &HFE AndAlso Body(1) = &HFF) Then UniCodeEncoder = New System.Text.UnicodeEncoding(True, True)
+                Return UniCodeEncoder.GetString(Body).TrimStart(ChrW(&HFEFF))
             Case 3
                 If EncodingByte > -1 Then Return UTF8Encoder.GetString(InBytes)
                 Return UTF8Encoder.GetString(GetArrayPartB(InBytes, 1))
-            ' Unknown encoding values decode the whole array as ASCII, the leading byte included.
+            ' Unknown encoding values decode the whole array as ISO-8859-1, the leading byte included.
             Case Else
                 Return ANSIEncoder.GetString(InBytes)
         End Select
@@ -125,15 +129,16 @@ Friend Module ID3V2_Helper
     End Function
 
     ''' <summary>
-    ''' InBytes must start at the extended header. Its first four bytes give the count of bytes to
-    ''' skip, and everything from that offset on is returned; 00 00 00 0A keeps bytes from index 10.
-    ''' A size at or past the end yields an empty array.
+    ''' InBytes must start at the extended header. Its first four bytes give its size, synchsafe from
+    ''' version 4 on, and everything after the header is returned. Version 3 leaves the four size
+    ''' bytes out of the size, so 00 00 00 0A keeps bytes from index 14; version 4 counts them, so it
+    ''' keeps bytes from index 10. A size at or past the end yields an empty array.
     ''' </summary>
     Friend Function RemoveExtended(ByRef InBytes() As Byte, ByVal VersionMajor As Integer) As Byte()
         Dim IntC As Integer = -1
         Dim BytesOut() As Byte = New Byte() {}
-        Dim ExtendedSize As Integer = GetSize(InBytes, 0, 4, CBool(CInt(VersionMajor > 3) + 5))
-        For PartStart As Integer = 0 + ExtendedSize To InBytes.Length - 1
+        Dim ExtendedSize As Integer = GetSize(InBytes, 0, 4, VersionMajor > 3)
+        For PartStart As Integer = CInt(IIf(VersionMajor > 3, 0, 4)) + ExtendedSize To InBytes.Length - 1
             IntC += 1
             ReDim Preserve BytesOut(IntC)
             BytesOut(IntC) = InBytes(PartStart)
@@ -142,8 +147,8 @@ Friend Module ID3V2_Helper
     End Function
 
     ''' <summary>
-    ''' Drops every zero byte and keeps all others, so 41 00 42 becomes 41 42 just as FF 00 E0
-    ''' becomes FF E0. Zero bytes inside frame data, such as text terminators, are dropped too.
+    ''' Drops each zero byte that follows FF and keeps all others, so FF 00 E0 becomes FF E0 while
+    ''' 41 00 42 stays as it is.
     ''' </summary>
     Friend Function DeUnsynch(ByRef InBytes() As Byte) As Byte()
         Dim IntC As Integer = -1
@@ -154,13 +159,13 @@ Friend Module ID3V2_Helper
                 Case 255
                     NeedsConversionTo = 1
                 Case 0
-                    NeedsConversionTo = 2
+                    If NeedsConversionTo = 1 Then NeedsConversionTo = 2 Else NeedsConversionTo = 0
                 Case Else
                     NeedsConversionTo = 0
             End Select
             Select Case NeedsConversionTo
                 Case 2
-                    'Do not include this byte (note: Really De-Unsynchronisation should add 255 for every 0 there is. But this is not usually done by ID3 editors and because of that I do it their way)
+                    'Do not include this byte: unsynchronisation put it after the FF before it
                 Case Else
                     IntC += 1
                     ReDim Preserve BytesOut(IntC)

@@ -90,9 +90,9 @@ Namespace FileNfo
             tChannelExtL1(1, 0) = ChannelModesExtensionL1.Bands12to31
             tChannelExtL1(1, 1) = ChannelModesExtensionL1.Bands16to31
             tChannelExtL3(0, 0) = ChannelModesExtensionL3.None
-            tChannelExtL3(0, 1) = ChannelModesExtensionL3.None
-            tChannelExtL3(1, 0) = ChannelModesExtensionL3.None
-            tChannelExtL3(1, 1) = ChannelModesExtensionL3.None
+            tChannelExtL3(0, 1) = ChannelModesExtensionL3.IntensityStereo
+            tChannelExtL3(1, 0) = ChannelModesExtensionL3.MsStereo
+            tChannelExtL3(1, 1) = ChannelModesExtensionL3.IntensityAndMsStereo
             tEmp(0, 0) = EmphasisModes.None
             tEmp(0, 1) = EmphasisModes.e50_15ms
             tEmp(1, 0) = EmphasisModes.Reserved
@@ -367,6 +367,9 @@ Namespace FileNfo
                 vTested = True
             Catch ex As Exception
                 vTested = False
+            Finally
+                ' Only the stream that this constructor opened is closed.
+                If fs IsNot Nothing Then fs.Close()
             End Try
         End Sub
         ''' <summary>
@@ -453,8 +456,8 @@ Namespace FileNfo
 
             vPadding = ba(22)
             vChannelMode = tChannelModes(b2i(ba(24)), b2i(ba(25)))
-            ' Every layer 3 extension entry is None, so ChannelModeExtension is always 0 for layer
-            ' 3; other layers, including layer 0, use the band table.
+            ' Layer 3 names the stereo coding in use, the first bit for MS stereo and the second for
+            ' intensity stereo; other layers, including layer 0, use the band table.
             If vLayer = 3 Then
                 vChannelExt = tChannelExtL3(b2i(ba(26)), b2i(ba(27)))
             Else
