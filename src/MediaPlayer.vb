@@ -1,10 +1,10 @@
 Imports System.IO.Path
 Public Class MediaPlayer
     ''' <summary>
-    ''' 0 means playing (pause icon shown) and -1 means paused or ended; btnPlay toggles between
-    ''' them.
+    ''' 0 means playing (pause icon shown) and -1 means paused, ended or not yet started, as the
+    ''' designer's play icon shows; btnPlay toggles between them.
     ''' </summary>
-    Dim PlaySts As Integer = 0
+    Dim PlaySts As Integer = -1
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         ' Disposes this player, then shows DisplayForm's button panel again.
@@ -17,12 +17,9 @@ Public Class MediaPlayer
         DisplayForm.TimerLoad.Enabled = False
         If OpenFileX.ShowDialog = Windows.Forms.DialogResult.OK And OpenFileX.FileName <> "" Then
             For Each strFile As String In OpenFileX.FileNames
-                ' Each match overwrites URL, so only the last one stays loaded. Mixed-case
-                ' extensions never match.
-                If strFile.ToString.EndsWith(".avi") Or strFile.ToString.EndsWith(".wmv") Or strFile.ToString.EndsWith(".mkv") Or strFile.ToString.EndsWith(".mov") Or strFile.ToString.EndsWith(".mpg") Or strFile.ToString.EndsWith(".flv") _
- Or strFile.ToString.EndsWith(".mpeg") Or strFile.ToString.EndsWith(".wma") Or strFile.ToString.EndsWith(".divx") Or strFile.ToString.EndsWith(".mp4") _
-Or strFile.ToString.EndsWith(".AVI") Or strFile.ToString.EndsWith(".WMV") Or strFile.ToString.EndsWith(".MKV") Or strFile.ToString.EndsWith(".MOV") Or strFile.ToString.EndsWith(".MPG") Or strFile.ToString.EndsWith(".FLV") _
-Or strFile.ToString.EndsWith(".MPEG") Or strFile.ToString.EndsWith(".WMA") Or strFile.ToString.EndsWith(".DIVX") Or strFile.ToString.EndsWith(".MP4") Then
+                ' Each match overwrites URL, so only the last one stays loaded. The extensions are
+                ' those that the dialog's filter offers, in any case.
+                If {".avi", ".mp4", ".wmv", ".wma", ".mp3", ".divx", ".mpg", ".flv", ".mkv", ".mp2", ".mov", ".mpeg"}.Contains(GetExtension(strFile).ToLower) Then
                     AxMediaPlayer.URL = strFile
                     btnPlay.Image = My.Resources.PauseVideo
                     PlaySts = 0

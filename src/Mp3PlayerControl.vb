@@ -22,7 +22,12 @@ Public Class Mp3PlayerControl
 
     Private Sub btnAddFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFile.Click
         Pather = "D:\Muzica\Internet\09.06.2011"
-        Call FileCollector()
+        ' Where this folder is missing, the scan's error is shown as Add Folder shows it.
+        Try
+            Call FileCollector()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Text)
+        End Try
     End Sub
 
     Private Sub btnAddFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddFolder.Click
@@ -220,7 +225,8 @@ Public Class Mp3PlayerControl
 
     Private Sub pbNextSong_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbNextSong.Click
 
-        ' Past the last track, playback wraps to the first, the same as automatic advance.
+        ' Past the last track, playback wraps to the first, the same as automatic advance; with an
+        ' empty playlist nothing happens.
         If SongIntger < Val(lstMusic.Items.Count - 1) Then
             SongIntger = SongIntger + 1
             lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
@@ -230,7 +236,7 @@ Public Class Mp3PlayerControl
             AxMp3Player.Ctlcontrols.play()
             pbPlay.Image = My.Resources.BtnPauseMp3
 
-        Else
+        ElseIf lstMusic.Items.Count > 0 Then
             SongIntger = 0
             lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
 

@@ -12,6 +12,8 @@ Public Class PhotoControl
         ' even when listing the folder fails.
         DisplayForm.TimerLoad.Enabled = False
         Lister.Items.Clear()
+        ' The list is empty until FileCollector fills it, even where the dialog is cancelled.
+        PhotosCount = -1
         ' Must be reset before FileCollector runs, because it shows the item at this index.
         PhotoInteger = 0
         pbMain.Image = Nothing

@@ -30,6 +30,7 @@ Public Class Wallpaper
                 key.SetValue("WallpaperStyle", "2")
                 key.SetValue("TileWallpaper", "0")
         End Select
+        key.Close()
         ' The style values are written first so they are in place when this call applies the
         ' image. The flags save the setting to the user profile and broadcast the change.
         SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, path,

@@ -32,6 +32,10 @@ Public Class MediaPlayerTests
         Assert.Equal(last, video.AxMediaPlayer.URL)
         Assert.Equal(WMPPlayState.wmppsPlaying, video.AxMediaPlayer.playState)
         Assert.True(Forms.DisplayForm.TimerLoad.Enabled)
+
+        Dim song = Mp3(Path.Combine(folder, "song.Mp3"), 10)
+        OpenFiles("song.Mp3")
+        Assert.Equal(song, video.AxMediaPlayer.URL)
     End Sub
 
     <Fact>

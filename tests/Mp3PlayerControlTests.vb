@@ -42,6 +42,8 @@ Public Class Mp3PlayerControlTests
     <Fact>
     Public Sub AddFileListsTheFolderItNames()
         Dim named = Path.Combine(Environment.CurrentDirectory, "D:\Muzica\Internet\09.06.2011")
+        Assert.NotNull(Cancelling(AddressOf music.btnAddFile.PerformClick))
+        Assert.Empty(music.lstMusic.Items)
         Directory.CreateDirectory(named)
         Try
             Mp3(Path.Combine(named, "song.mp3"), 10)
@@ -99,6 +101,8 @@ Public Class Mp3PlayerControlTests
 
     <Fact>
     Public Sub NextWrapsToTheFirstTrackAndPreviousStopsAtIt()
+        Raise(music.pbNextSong, "OnClick", EventArgs.Empty)
+        Assert.Equal("", music.AxMp3Player.URL)
         Track("one.mp3", 100)
         Track("two.mp3", 100)
         AddFolder()

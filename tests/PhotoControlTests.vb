@@ -59,6 +59,15 @@ Public Class PhotoControlTests
     End Sub
 
     <Fact>
+    Public Sub OpenCancelledShowsNothingAndPagingDoesNothing()
+        OpenPictures()
+        Assert.NotNull(Cancelling(AddressOf photos.btnOpen.PerformClick))
+        photos.btnNextPhoto.PerformClick()
+        photos.btnPreviousPhoto.PerformClick()
+        Assert.Null(photos.pbMain.Image)
+    End Sub
+
+    <Fact>
     Public Sub NextAndPreviousMoveOnePictureAndStopAtTheEnds()
         Dim listed = OpenPictures()
         Dim steps = {(photos.btnNextPhoto, 1), (photos.btnNextPhoto, 2), (photos.btnNextPhoto, 2),

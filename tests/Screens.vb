@@ -55,6 +55,25 @@ Module Screens
     End Function
 
     ''' <summary>
+    ''' Does what opens a window that waits for the user, a message or a dialog, and closes that
+    ''' window as the user presses Cancel. Returns the window, or Nothing where none opened.
+    ''' </summary>
+    Public Function Cancelling(ByVal action As Action) As Form
+        Dim shown As Form = Nothing
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    shown = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(form) form.Modal)
+                                    If shown Is Nothing Then Return
+                                    answer.Stop()
+                                    shown.DialogResult = DialogResult.Cancel
+                                End Sub
+        answer.Start()
+        action()
+        answer.Dispose()
+        Return shown
+    End Function
+
+    ''' <summary>
     ''' Lets the screens' timers and events run until done holds, or fails after ten seconds.
     ''' </summary>
     Public Sub WaitUntil(ByVal done As Func(Of Boolean))
