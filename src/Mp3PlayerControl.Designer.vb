@@ -41,7 +41,7 @@ Partial Class Mp3PlayerControl
         Me.pbVolumUp = New System.Windows.Forms.PictureBox()
         Me.pbVolumIcon = New System.Windows.Forms.PictureBox()
         Me.pbExitApplication = New System.Windows.Forms.PictureBox()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.pbBackward = New System.Windows.Forms.PictureBox()
         Me.pbNextSong = New System.Windows.Forms.PictureBox()
         Me.pbPreviousSong = New System.Windows.Forms.PictureBox()
         Me.pbForward = New System.Windows.Forms.PictureBox()
@@ -55,7 +55,7 @@ Partial Class Mp3PlayerControl
         CType(Me.pbVolumUp, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbVolumIcon, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbExitApplication, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pbBackward, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbNextSong, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbPreviousSong, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbForward, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -227,15 +227,15 @@ Partial Class Mp3PlayerControl
         Me.pbExitApplication.TabIndex = 13
         Me.pbExitApplication.TabStop = False
         '
-        'PictureBox1
+        'pbBackward
         '
-        Me.PictureBox1.Image = My.Resources.BtnPreviosMp3
-        Me.PictureBox1.Location = New System.Drawing.Point(42, 120)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(32, 32)
-        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.PictureBox1.TabIndex = 12
-        Me.PictureBox1.TabStop = False
+        Me.pbBackward.Image = My.Resources.BtnPreviosMp3
+        Me.pbBackward.Location = New System.Drawing.Point(42, 120)
+        Me.pbBackward.Name = "pbBackward"
+        Me.pbBackward.Size = New System.Drawing.Size(32, 32)
+        Me.pbBackward.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.pbBackward.TabIndex = 12
+        Me.pbBackward.TabStop = False
         '
         'pbNextSong
         '
@@ -307,7 +307,7 @@ Partial Class Mp3PlayerControl
         Me.Controls.Add(Me.pbVolumIcon)
         Me.Controls.Add(Me.pbTrack)
         Me.Controls.Add(Me.pbExitApplication)
-        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.pbBackward)
         Me.Controls.Add(Me.pbNextSong)
         Me.Controls.Add(Me.pbPreviousSong)
         Me.Controls.Add(Me.pbForward)
@@ -327,7 +327,7 @@ Partial Class Mp3PlayerControl
         CType(Me.pbVolumUp, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbVolumIcon, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbExitApplication, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbBackward, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbNextSong, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbPreviousSong, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbForward, System.ComponentModel.ISupportInitialize).EndInit()
@@ -354,7 +354,7 @@ Partial Class Mp3PlayerControl
     Friend WithEvents pbPreviousSong As System.Windows.Forms.PictureBox
     Friend WithEvents pbNextSong As System.Windows.Forms.PictureBox
     Friend WithEvents TimerAutoNext As System.Windows.Forms.Timer
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents pbBackward As System.Windows.Forms.PictureBox
     Friend WithEvents pbExitApplication As System.Windows.Forms.PictureBox
     Friend WithEvents pbTrack As CalreTor.ProgressBarLabel
     Friend WithEvents pbVolumIcon As System.Windows.Forms.PictureBox

@@ -16,7 +16,7 @@ Public Class Mp3PlayerControl
     ''' <summary>
     ''' Index of the current track in both playlist lists.
     ''' </summary>
-    Dim SongIntger As Integer = 0
+    Dim SongInteger As Integer = 0
     Dim ArtistString As String = "Unknown Artist"
     Dim TitleString As String = "Unknown Title"
 
@@ -58,20 +58,20 @@ Public Class Mp3PlayerControl
 
     Sub FileCollector()
 
-        Dim directoru As String
-        Dim fincol As FileInfo
-        Dim strShult As String
+        Dim strFile As String
+        Dim fi As FileInfo
+        Dim strName As String
 
-        For Each directoru In Directory.GetFiles(Pather)
+        For Each strFile In Directory.GetFiles(Pather)
 
-            fincol = New FileInfo(directoru)
+            fi = New FileInfo(strFile)
             ' The match is exact and case-sensitive, so ".MP3" files are left out.
-            If fincol.Extension.ToString = ".mp3" Then
-                lstLinks.Items.Add(fincol.FullName)
+            If fi.Extension = ".mp3" Then
+                lstLinks.Items.Add(fi.FullName)
 
                 ' Replace strips every ".mp3" in the name, so "a.mp3.mp3" becomes "a".
-                strShult = fincol.Name.Replace(".mp3", "")
-                lstMusic.Items.Add(strShult)
+                strName = fi.Name.Replace(".mp3", "")
+                lstMusic.Items.Add(strName)
             End If
 
         Next
@@ -86,7 +86,7 @@ Public Class Mp3PlayerControl
 
         For Each dsi As DirectoryInfo In di.GetDirectories
             For Each fi As FileInfo In dsi.GetFiles
-                If fi.Extension.ToString = ".mp3" Then
+                If fi.Extension = ".mp3" Then
                     lstLinks.Items.Add(fi.FullName)
 
                     Dim s As String = fi.Name.Replace(".mp3", "")
@@ -111,7 +111,7 @@ Public Class Mp3PlayerControl
             pbTrack.MinValue = 0.0R
             ' The duration in seconds is turned into a whole number for MaxValue, so 215.6 becomes
             ' 216.
-            Dim _Val As Integer = AxMp3Player.currentMedia.duration.ToString
+            Dim _Val As Integer = AxMp3Player.currentMedia.duration
             pbTrack.MaxValue = _Val
             Call CollectInfo()
 
@@ -168,12 +168,11 @@ Public Class Mp3PlayerControl
 
         ' SelectedIndex is -1 when the double-click hits no item.
         If lstMusic.SelectedIndex < 0 Then Exit Sub
-        SongIntger = lstMusic.SelectedIndex
+        SongInteger = lstMusic.SelectedIndex
 
         ' Indexes in lstMusic are valid in lstLinks because both lists are only ever appended
         ' together, one entry each per file.
-        Dim Link As String = lstLinks.Items(SongIntger).ToString
-        AxMp3Player.URL = Link
+        AxMp3Player.URL = lstLinks.Items(SongInteger).ToString
         AxMp3Player.Ctlcontrols.play()
         pbPlay.Image = My.Resources.BtnPauseMp3
 
@@ -185,7 +184,7 @@ Public Class Mp3PlayerControl
         Dim _Val As Integer = AxMp3Player.Ctlcontrols.currentPosition
         pbTrack.value = _Val
 
-        If ArtistString.ToString.Length > 17 Then
+        If ArtistString.Length > 17 Then
             ' Moves the last character to the front, so "ABCDEF" becomes "FABCDE". The field keeps
             ' the rotated text, so each 200 ms tick scrolls it one more step. Text of 17
             ' characters or fewer is shown as is.
@@ -195,7 +194,7 @@ Public Class Mp3PlayerControl
             lblName.Text = ArtistString
         End If
 
-        If TitleString.ToString.Length > 17 Then
+        If TitleString.Length > 17 Then
             TitleString = TitleString.Substring(TitleString.Length - 1, 1) + TitleString.Substring(0, TitleString.Length - 1)
             lblTitle.Text = TitleString
         Else
@@ -227,21 +226,19 @@ Public Class Mp3PlayerControl
 
         ' Past the last track, playback wraps to the first, the same as automatic advance; with an
         ' empty playlist nothing happens.
-        If SongIntger < Val(lstMusic.Items.Count - 1) Then
-            SongIntger = SongIntger + 1
-            lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
+        If SongInteger < lstMusic.Items.Count - 1 Then
+            SongInteger = SongInteger + 1
+            lstMusic.SelectedItem = lstMusic.Items.Item(SongInteger)
 
-            Dim Link As String = lstLinks.Items(SongIntger).ToString
-            AxMp3Player.URL = Link
+            AxMp3Player.URL = lstLinks.Items(SongInteger).ToString
             AxMp3Player.Ctlcontrols.play()
             pbPlay.Image = My.Resources.BtnPauseMp3
 
         ElseIf lstMusic.Items.Count > 0 Then
-            SongIntger = 0
-            lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
+            SongInteger = 0
+            lstMusic.SelectedItem = lstMusic.Items.Item(SongInteger)
 
-            Dim Link As String = lstLinks.Items(SongIntger).ToString
-            AxMp3Player.URL = Link
+            AxMp3Player.URL = lstLinks.Items(SongInteger).ToString
             AxMp3Player.Ctlcontrols.play()
             pbPlay.Image = My.Resources.BtnPauseMp3
 
@@ -252,12 +249,11 @@ Public Class Mp3PlayerControl
     Private Sub pbPreviousSong_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbPreviousSong.Click
 
         ' There is no wrap here, so at the first track this does nothing.
-        If SongIntger > 0 Then
-            SongIntger = SongIntger - 1
-            lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
+        If SongInteger > 0 Then
+            SongInteger = SongInteger - 1
+            lstMusic.SelectedItem = lstMusic.Items.Item(SongInteger)
 
-            Dim Link As String = lstLinks.Items(SongIntger).ToString
-            AxMp3Player.URL = Link
+            AxMp3Player.URL = lstLinks.Items(SongInteger).ToString
             AxMp3Player.Ctlcontrols.play()
             pbPlay.Image = My.Resources.BtnPauseMp3
         End If
@@ -266,12 +262,12 @@ Public Class Mp3PlayerControl
 
     Private Sub pbForward_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbForward.Click
 
-        ' Seeks 5 seconds forward; PictureBox1 seeks 5 seconds back.
+        ' Seeks 5 seconds forward; pbBackward seeks 5 seconds back.
         AxMp3Player.Ctlcontrols.currentPosition = AxMp3Player.Ctlcontrols.currentPosition + 5.0R
 
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub pbBackward_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbBackward.Click
 
         AxMp3Player.Ctlcontrols.currentPosition = AxMp3Player.Ctlcontrols.currentPosition - 5.0R
 
@@ -282,21 +278,19 @@ Public Class Mp3PlayerControl
         ' Stopped first so one end of track moves the playlist forward only once.
         TimerAutoNext.Stop()
         ' Past the last track, playback wraps to the first.
-        If SongIntger < Val(lstMusic.Items.Count - 1) Then
-            SongIntger = SongIntger + 1
-            lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
+        If SongInteger < lstMusic.Items.Count - 1 Then
+            SongInteger = SongInteger + 1
+            lstMusic.SelectedItem = lstMusic.Items.Item(SongInteger)
 
-            Dim Link As String = lstLinks.Items(SongIntger).ToString
-            AxMp3Player.URL = Link
+            AxMp3Player.URL = lstLinks.Items(SongInteger).ToString
             AxMp3Player.Ctlcontrols.play()
             pbPlay.Image = My.Resources.BtnPauseMp3
 
         Else
-            SongIntger = 0
-            lstMusic.SelectedItem = lstMusic.Items.Item(SongIntger)
+            SongInteger = 0
+            lstMusic.SelectedItem = lstMusic.Items.Item(SongInteger)
 
-            Dim Link As String = lstLinks.Items(SongIntger).ToString
-            AxMp3Player.URL = Link
+            AxMp3Player.URL = lstLinks.Items(SongInteger).ToString
             AxMp3Player.Ctlcontrols.play()
             pbPlay.Image = My.Resources.BtnPauseMp3
 
@@ -317,16 +311,16 @@ Public Class Mp3PlayerControl
         pbTrack.lblVolume.Text = AxMp3Player.settings.volume
 
         ' Icon bands are 0 for mute, 1–35 low, 36–69 medium and 70 and above max.
-        If Val(AxMp3Player.settings.volume) = 0 Then
+        If AxMp3Player.settings.volume = 0 Then
             pbVolumIcon.Image = My.Resources.VolumeMuteMp3
 
-        ElseIf Val(AxMp3Player.settings.volume) < 36 Then
+        ElseIf AxMp3Player.settings.volume < 36 Then
             pbVolumIcon.Image = My.Resources.VolumMicMp3
 
-        ElseIf Val(AxMp3Player.settings.volume) > 35 And Val(AxMp3Player.settings.volume) < 70 Then
+        ElseIf AxMp3Player.settings.volume > 35 And AxMp3Player.settings.volume < 70 Then
             pbVolumIcon.Image = My.Resources.VolumeMediuMp3
 
-        ElseIf Val(AxMp3Player.settings.volume) > 69 Then
+        ElseIf AxMp3Player.settings.volume > 69 Then
             pbVolumIcon.Image = My.Resources.VolumMaximMp3
 
         End If
@@ -342,16 +336,16 @@ Public Class Mp3PlayerControl
         AxMp3Player.settings.volume = AxMp3Player.settings.volume - 10
         pbTrack.lblVolume.Text = AxMp3Player.settings.volume
 
-        If Val(AxMp3Player.settings.volume) = 0 Then
+        If AxMp3Player.settings.volume = 0 Then
             pbVolumIcon.Image = My.Resources.VolumeMuteMp3
 
-        ElseIf Val(AxMp3Player.settings.volume) < 36 Then
+        ElseIf AxMp3Player.settings.volume < 36 Then
             pbVolumIcon.Image = My.Resources.VolumMicMp3
 
-        ElseIf Val(AxMp3Player.settings.volume) > 35 And Val(AxMp3Player.settings.volume) < 70 Then
+        ElseIf AxMp3Player.settings.volume > 35 And AxMp3Player.settings.volume < 70 Then
             pbVolumIcon.Image = My.Resources.VolumeMediuMp3
 
-        ElseIf Val(AxMp3Player.settings.volume) > 69 Then
+        ElseIf AxMp3Player.settings.volume > 69 Then
             pbVolumIcon.Image = My.Resources.VolumMaximMp3
 
         End If

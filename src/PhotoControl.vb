@@ -40,19 +40,18 @@ Public Class PhotoControl
     Public Sub FileCollector()
         Dim Filer() As String = Directory.GetFiles(Pather)
         For i As Integer = 0 To Filer.Length - 1
-            Dim TName As String = Filer(i)
-            Dim Files As New FileInfo(TName)
+            Dim CurrentFile As New FileInfo(Filer(i))
             ' Only all-lowercase or all-uppercase extensions match, so a file ending in ".Jpg" is
             ' skipped.
-            If Files.Extension.ToString = ".jpg" Or Files.Extension.ToString = ".png" Or Files.Extension.ToString = ".bmp" Or Files.Extension.ToString = ".gif" Or Files.Extension.ToString = ".JPG" Or Files.Extension.ToString = ".PNG" Or Files.Extension.ToString = ".BMP" Or Files.Extension.ToString = ".GIF" Then
-                Lister.Items.Add(Files.FullName)
+            If CurrentFile.Extension = ".jpg" Or CurrentFile.Extension = ".png" Or CurrentFile.Extension = ".bmp" Or CurrentFile.Extension = ".gif" Or CurrentFile.Extension = ".JPG" Or CurrentFile.Extension = ".PNG" Or CurrentFile.Extension = ".BMP" Or CurrentFile.Extension = ".GIF" Then
+                Lister.Items.Add(CurrentFile.FullName)
             End If
 
         Next
         ' Holds the last valid index, not the number of photos: 5 photos give 4, an empty folder
         ' gives -1, so Next never moves.
         PhotosCount = Lister.Items.Count - 1
-        If Val(Lister.Items.Count > 0) Then
+        If Lister.Items.Count > 0 Then
             pbMain.ImageLocation = Lister.Items.Item(PhotoInteger).ToString
         End If
     End Sub
@@ -70,8 +69,6 @@ Public Class PhotoControl
         If PhotoInteger < PhotosCount Then
             PhotoInteger = PhotoInteger + 1
             pbMain.ImageLocation = Lister.Items(PhotoInteger).ToString
-        Else
-
         End If
     End Sub
 
@@ -114,32 +111,24 @@ Public Class PhotoControl
     End Sub
 
     Private Sub ViewExternalApplicationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewExternalApplicationToolStripMenuItem.Click
-        Dim ImageLocationExternally As String = pbMain.ImageLocation
-        Process.Start(ImageLocationExternally)
+        Process.Start(pbMain.ImageLocation)
     End Sub
     Private Sub RefreshPictureToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RefreshPictureToolStripMenuItem.Click
         pbMain.Refresh()
     End Sub
     Private Sub StretchedViewModeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StretchedViewModeToolStripMenuItem.Click
 
-        Dim Tip As String = "Stretched"
-        Dim ImageLocation As String = pbMain.ImageLocation
         Dim Fundal As New Wallpaper
-        ' Tip must match a Wallpaper.Style member name exactly, or Enum.Parse throws.
-        Fundal.SetWallpaper(ImageLocation, [Enum].Parse(GetType(Wallpaper.Style), Tip))
+        Fundal.SetWallpaper(pbMain.ImageLocation, Wallpaper.Style.Stretched)
     End Sub
 
     Private Sub CenterViewPhotoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CenterViewPhotoToolStripMenuItem.Click
-        Dim Tip As String = "Centered"
-        Dim ImageLocation As String = pbMain.ImageLocation
         Dim Fundal As New Wallpaper
-        Fundal.SetWallpaper(ImageLocation, [Enum].Parse(GetType(Wallpaper.Style), Tip))
+        Fundal.SetWallpaper(pbMain.ImageLocation, Wallpaper.Style.Centered)
     End Sub
 
     Private Sub TiledViewModeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TiledViewModeToolStripMenuItem.Click
-        Dim Tip As String = "Tiled"
-        Dim ImageLocation As String = pbMain.ImageLocation
         Dim Fundal As New Wallpaper
-        Fundal.SetWallpaper(ImageLocation, [Enum].Parse(GetType(Wallpaper.Style), Tip))
+        Fundal.SetWallpaper(pbMain.ImageLocation, Wallpaper.Style.Tiled)
     End Sub
 End Class

@@ -37,8 +37,8 @@ Public Class ProgressBarLabel
         Dim brush As Brush = New SolidBrush(Me.ForeColor)
         Dim gradientBrush As LinearGradientBrush = _
             New LinearGradientBrush(New Rectangle(0, 0, Me.Width, Me.Height), _
-                                    Color.FromArgb(CInt(255), Color.White), _
-                                    Color.FromArgb(CInt(50), Color.White), LinearGradientMode.ForwardDiagonal)
+                                    Color.FromArgb(255, Color.White), _
+                                    Color.FromArgb(50, Color.White), LinearGradientMode.ForwardDiagonal)
         ' Bar width is the value's share of MaxValue, e.g. 30 of 120 on the 225-pixel control
         ' gives 56 pixels (CInt rounds 56.25).
         Dim w As Integer = CInt(percent / Me.MaxValue * Me.Width)

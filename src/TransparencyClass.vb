@@ -30,7 +30,7 @@ Public Class TransparencyClass
 
             Dim blend As New Win32.BLENDFUNCTION
             blend.BlendOp = Win32.AC_SRC_OVER
-            blend.BlendFlags = CByte(0)
+            blend.BlendFlags = 0
             blend.SourceConstantAlpha = opacity
             blend.AlphaFormat = Win32.AC_SRC_ALPHA
 

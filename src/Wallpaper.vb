@@ -17,16 +17,15 @@ Public Class Wallpaper
 
     Public Sub SetWallpaper(ByVal path As String, ByVal selectedStyle As Style)
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Control Panel\Desktop", True)
-        ' Cases 0, 1 and 2 are Tiled, Centered and Stretched in enum order; any other value leaves
-        ' both registry values as they were.
+        ' A value outside the enum leaves both registry values as they were.
         Select Case selectedStyle
-            Case 0
+            Case Style.Tiled
                 key.SetValue("WallpaperStyle", "1")
                 key.SetValue("TileWallpaper", "1")
-            Case 1
+            Case Style.Centered
                 key.SetValue("WallpaperStyle", "1")
                 key.SetValue("TileWallpaper", "0")
-            Case 2
+            Case Style.Stretched
                 key.SetValue("WallpaperStyle", "2")
                 key.SetValue("TileWallpaper", "0")
         End Select

@@ -80,7 +80,7 @@ Public Class Mp3PlayerControlTests
 
         Raise(music.pbForward, "OnClick", EventArgs.Empty)
         WaitUntil(Function() music.pbTrack.lblTime.Text = "00:05" AndAlso music.pbTrack.value = 5)
-        Raise(music.PictureBox1, "OnClick", EventArgs.Empty)
+        Raise(music.pbBackward, "OnClick", EventArgs.Empty)
         WaitUntil(Function() music.pbTrack.lblTime.Text = "00:00" AndAlso music.pbTrack.value = 0)
     End Sub
 
