@@ -68,22 +68,21 @@ Public Class ID3V1
                 ' Zero bytes are skipped, so null padding disappears. A field's text is its
                 ' nonzero bytes joined, e.g. bytes 65, 0, 66 give "AB".
                 If buffer(m) <> 0 Then
-                    Dim x As Integer = m
                     ' Byte offsets: 0-2 marker, 3-32 title (30), 33-62 artist (30), 63-92 album
                     ' (30), 93-96 year (4), 97-126 comment (30), 127 genre.
-                    If (x = 127) Then
+                    If (m = 127) Then
                         ' Chr turns each byte into one character through the current ANSI code
                         ' page.
                         sv(6) += Chr(buffer(m))
-                    ElseIf (x > 96) Then
+                    ElseIf (m > 96) Then
                         sv(5) += Chr(buffer(m))
-                    ElseIf (x > 92) Then
+                    ElseIf (m > 92) Then
                         sv(4) += Chr(buffer(m))
-                    ElseIf (x > 62) Then
+                    ElseIf (m > 62) Then
                         sv(3) += Chr(buffer(m))
-                    ElseIf (x > 32) Then
+                    ElseIf (m > 32) Then
                         sv(2) += Chr(buffer(m))
-                    ElseIf (x > 2) Then
+                    ElseIf (m > 2) Then
                         sv(1) += Chr(buffer(m))
                     Else
                         sv(0) += Chr(buffer(m))
@@ -97,8 +96,8 @@ Public Class ID3V1
                     ' out. The genre is always added, as its byte is a number, not text.
                     sv(m) = RTrim(sv(m))
                     If sv(m).Length > 0 Or m = 6 Then
-                        Dim sp As New String(CType("", Char()))
-                        Dim sd As New String(CType("", Char()))
+                        Dim sp As String = ""
+                        Dim sd As String = ""
                         Select Case m
                             Case 1
                                 sp = "Title"

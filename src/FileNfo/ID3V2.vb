@@ -128,11 +128,11 @@ Namespace FileNfo
                     Dim j As Int32 = -1
                     Dim i As Int32
                     Dim Name As String
-                    Dim vSz As Integer
-                    Dim vFlagDeUnsynch As Boolean
+                    Dim NameSum As Integer
+                    Dim FlagCompression As Boolean
                     Dim bBody() As Byte
                     Dim sz As Integer
-                    Dim FlagCompression As Boolean
+                    Dim FlagUnsynch As Boolean
                     Dim n As Integer
 
                     fs.Position = 10
@@ -150,27 +150,27 @@ Namespace FileNfo
                     Do While i < bTag.Length
                         '#Frame Header
                         Name = ID3V2_Helper.GetArrayPart(bTag, i, vFrameSize)
-                        vSz = ID3V2_Helper.CalculateArrayPart(bTag, i, vFrameSize)
+                        NameSum = ID3V2_Helper.CalculateArrayPart(bTag, i, vFrameSize)
                         sz = IIf(vMajor > &H2, ID3V2_Helper.GetSize(bTag, i + 4, 4, vMajor >= &H4), ID3V2_Helper.GetSize(bTag, i + 3, 3, False)) 'Get size of each frame.
 
                         '#Flags
-                        vFlagDeUnsynch = False
                         FlagCompression = False
+                        FlagUnsynch = False
                         bBody = {}
                         j = -1
-                        If vSz = 0 Then Exit Do
+                        If NameSum = 0 Then Exit Do
                         If vMajor > 2 Then 'Only 2.2 hasn't any flags for each frame.
                             If vMajor >= 4 Then
-                                vFlagDeUnsynch = ID3V2_Helper.GetBIT(bTag(i + (vFrameSizeHeader - 1)), 4)
+                                FlagCompression = ID3V2_Helper.GetBIT(bTag(i + (vFrameSizeHeader - 1)), 4)
                             Else
                                 'ID3-2.3 https://id3.org/id3v2.3.0
                                 'Reserved            = %v0000000
-                                vFlagDeUnsynch = ID3V2_Helper.GetBIT(bTag(i + (vFrameSizeHeader - 1)), 0)
+                                FlagCompression = ID3V2_Helper.GetBIT(bTag(i + (vFrameSizeHeader - 1)), 0)
                             End If
                         End If
 
-                        If Not vFlagDeUnsynch Then
-                            If vMajor >= 4 Then FlagCompression = ID3V2_Helper.GetBIT(bTag(i + (vFrameSizeHeader - 1)), 6)
+                        If Not FlagCompression Then
+                            If vMajor >= 4 Then FlagUnsynch = ID3V2_Helper.GetBIT(bTag(i + (vFrameSizeHeader - 1)), 6)
 
                             For n = (i + (vFrameSizeHeader)) To ((i + sz - 1) + vFrameSizeHeader)
                                 j += 1
@@ -178,7 +178,7 @@ Namespace FileNfo
                                 bBody(j) = bTag(n)
                             Next
 
-                            If FlagCompression Then bBody = ID3V2_Helper.DeUnsynch(bBody)
+                            If FlagUnsynch Then bBody = ID3V2_Helper.DeUnsynch(bBody)
 
                             If bBody.Length > 0 Then ProcessFrameData(bBody, Name)
                         End If
@@ -242,9 +242,9 @@ Namespace FileNfo
         End Sub
 
         Private Class AttachedPicture
-            Private vDesc As String = New String("")
-            Private vMime As String = New String("")
-            Private vType As String = New String("")
+            Private vDesc As String = ""
+            Private vMime As String = ""
+            Private vType As String = ""
             Private vImg() As Byte
 
             Public ReadOnly Property Description As String
@@ -272,9 +272,9 @@ Namespace FileNfo
             End Property
 
             Private Sub Process23(ByRef InBytes() As Byte)
-                Dim CorrectedEncoding As String = New String("")
-                Dim ImgType As String = New String("")
-                Dim IsImgLink As String = New String("")
+                Dim Desc As String = ""
+                Dim ImgType As String = ""
+                Dim Mime As String = ""
                 Dim eByte As Integer
                 Dim j, n As Integer
                 Dim vTmp() As Byte
@@ -287,7 +287,7 @@ Namespace FileNfo
                         j += 1
                         Exit For
                     Else
-                        IsImgLink += Chr(InBytes(j))
+                        Mime += Chr(InBytes(j))
                     End If
                 Next
 
@@ -300,17 +300,17 @@ Namespace FileNfo
 
                 If (j - n) > 0 Then 'Desc
                     vTmp = ID3V2_Helper.GetArrayPartB(InBytes, n, j - n)
-                    CorrectedEncoding = ID3V2_Helper.GetText(vTmp, eByte)
+                    Desc = ID3V2_Helper.GetText(vTmp, eByte)
                 End If
 
-                If IsImgLink = "-->" Then 'Link
+                If Mime = "-->" Then 'Link
                     Try
                         Using mClient As WebClient = New WebClient()
                             Dim oURI As Uri = New Uri(ID3V2_Helper.GetArrayPart(InBytes, j + 1, -1)) 'Retrieve the URL
                             'Only a web address is fetched, never a local file or another scheme
                             If oURI.Scheme <> Uri.UriSchemeHttp And oURI.Scheme <> Uri.UriSchemeHttps Then Throw New NotSupportedException(oURI.Scheme)
                             ImageData = mClient.DownloadData(oURI)
-                            IsImgLink = mClient.ResponseHeaders.Item("Content-Type")
+                            Mime = mClient.ResponseHeaders.Item("Content-Type")
                         End Using
 
                     Catch ex As Exception
@@ -322,21 +322,21 @@ Namespace FileNfo
 
                 Me.vImg = ImageData
                 Me.vType = ImgType
-                Me.vDesc = CorrectedEncoding
-                Me.vMime = IsImgLink
+                Me.vDesc = Desc
+                Me.vMime = Mime
             End Sub
 
             Private Sub Process20(ByRef InBytes() As Byte)
-                Dim CorrectedEncoding As String = New String("")
+                Dim Desc As String = ""
                 Dim eByte As Integer
-                Dim ImgFormat As String = New String("")
-                Dim ImgType As String = New String("")
+                Dim ImgFormat As String = ""
+                Dim ImgType As String = ""
                 Dim Img As String
                 Dim j As Integer
                 Dim vTmp() As Byte
                 Dim ImageData() As Byte
 
-                Img = New String("")
+                Img = ""
 
                 eByte = InBytes(0)
                 Img += Chr(InBytes(1))
@@ -350,7 +350,7 @@ Namespace FileNfo
 
                 If (j - 5) > 0 Then 'Desc
                     vTmp = ID3V2_Helper.GetArrayPartB(InBytes, 5, j - 5)
-                    CorrectedEncoding = ID3V2_Helper.GetText(vTmp, eByte)
+                    Desc = ID3V2_Helper.GetText(vTmp, eByte)
                 End If
 
                 If Img = "-->" Then 'Link
@@ -381,7 +381,7 @@ Namespace FileNfo
 
                 Me.vImg = ImageData
                 Me.vType = ImgType
-                Me.vDesc = CorrectedEncoding
+                Me.vDesc = Desc
                 Me.vMime = ImgFormat
             End Sub
 
@@ -413,7 +413,7 @@ Namespace FileNfo
             End Property
 
             Private Sub Process(ByRef InBytes() As Byte, ByVal UserDefined As Boolean)
-                Dim Desc As String = New String("")
+                Dim Desc As String = ""
                 Dim i As Integer
                 Dim vTmp() As Byte
 
@@ -472,9 +472,9 @@ Namespace FileNfo
 
 
             Private Sub Process(ByRef InBytes() As Byte)
-                Dim ProgDescription As String = New String("")
-                Dim FullText As String = New String("")
-                Dim LanguageISO As String = New String("")
+                Dim ProgDescription As String = ""
+                Dim FullText As String = ""
+                Dim LanguageISO As String = ""
                 Dim FoundLangISO As Boolean = False
 
                 Dim j As Integer

@@ -9,7 +9,7 @@ Friend Module ID3V2_Helper
     ''' </summary>
     Friend Function SwapBits(ByRef InBits As System.Collections.BitArray) As System.Collections.BitArray
         'Swap the bits per byte (since the bits are always read from left to right, even when talking about the least significant bit)
-        Dim OutBytes As New Collections.BitArray(InBits)
+        Dim OutBits As New Collections.BitArray(InBits)
 
         If BitConverter.IsLittleEndian = True Then
             ' For a length of 8 the bound is CInt(9/8 - 1) = 0, so one byte is processed; only
@@ -18,11 +18,11 @@ Friend Module ID3V2_Helper
                 Dim BitPosition As Integer = -1
                 For BitPositionB As Integer = ((BytePartA * 8) + 7) To BytePartA * 8 Step -1
                     BitPosition += 1
-                    OutBytes(CInt((BytePartA * 8) + BitPosition)) = InBits(BitPositionB)
+                    OutBits((BytePartA * 8) + BitPosition) = InBits(BitPositionB)
                 Next
             Next
             ' This is a new BitArray; InBits itself is left as it was.
-            Return OutBytes
+            Return OutBits
         Else
             ' On big-endian hosts the input comes back as given.
             Return InBits
@@ -38,7 +38,7 @@ Friend Module ID3V2_Helper
         Dim Bit As New Collections.BitArray(InBit)
         Bit = SwapBits(Bit)
         If Position > 7 Then Return False
-        Return Bit(CInt(Position))
+        Return Bit(Position)
     End Function
     ''' <summary>
     ''' With EncodingByte omitted the first byte is taken as the encoding byte and left out of the
@@ -179,7 +179,6 @@ Friend Module ID3V2_Helper
     ''' gives "Unknown".
     ''' </summary>
     Friend Function GetFrameFriendlyName(ByVal FrameName As String) As String
-        Dim ANSIEncoder As New System.Text.ASCIIEncoding
         Select Case FrameName
             Case "AENC"
                 Return ("Audio encryption")
@@ -365,7 +364,7 @@ Friend Module ID3V2_Helper
     ''' Picture types run 0 to 20; any higher value stays "Unknown".
     ''' </summary>
     Friend Function GetPictureFriendlyName(ByVal InByte As Byte) As String
-        Dim SOut As New String(CType("Unknown", Char()))
+        Dim SOut As String = "Unknown"
         Select Case InByte
             Case 0 : SOut = ("Other")
             Case 1 : SOut = ("Icon")

@@ -323,7 +323,7 @@ Namespace FileNfo
                 Return vChannelExt
             End Get
         End Property
-        Public ReadOnly Property Copyrigthed() As Boolean
+        Public ReadOnly Property Copyrighted() As Boolean
             Get
                 Return vCopyright
             End Get
@@ -404,10 +404,9 @@ Namespace FileNfo
             ba = New BitArray(Frame)
             ba = ID3V2_Helper.SwapBits(ba)
             If Not ba(11) And Not ba(12) Then
-                ' Assigning 2.5 to an Integer rounds half to even, so the major version becomes 2;
                 ' MPEG 2.5 is told apart from version 2 only by minor 5, and it shares the version
                 ' 2 bit rate tables.
-                vMajor = 2.5
+                vMajor = 2
                 vMinor = 5
             ElseIf Not ba(11) And ba(12) Then
                 ' The reserved version pattern 01 gives major 0, which matches no bit rate branch
