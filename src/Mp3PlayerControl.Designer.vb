@@ -40,7 +40,7 @@ Partial Class Mp3PlayerControl
         Me.pbVolumDown = New System.Windows.Forms.PictureBox()
         Me.pbVolumUp = New System.Windows.Forms.PictureBox()
         Me.pbVolumIcon = New System.Windows.Forms.PictureBox()
-        Me.pbExitApplication = New System.Windows.Forms.PictureBox()
+        Me.pbClosePlayer = New System.Windows.Forms.PictureBox()
         Me.pbBackward = New System.Windows.Forms.PictureBox()
         Me.pbNextSong = New System.Windows.Forms.PictureBox()
         Me.pbPreviousSong = New System.Windows.Forms.PictureBox()
@@ -54,7 +54,7 @@ Partial Class Mp3PlayerControl
         CType(Me.pbVolumDown, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbVolumUp, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbVolumIcon, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.pbExitApplication, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pbClosePlayer, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbBackward, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbNextSong, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbPreviousSong, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -217,15 +217,15 @@ Partial Class Mp3PlayerControl
         Me.pbVolumIcon.TabIndex = 15
         Me.pbVolumIcon.TabStop = False
         '
-        'pbExitApplication
+        'pbClosePlayer
         '
-        Me.pbExitApplication.Image = My.Resources.ClosePlayer
-        Me.pbExitApplication.Location = New System.Drawing.Point(200, 338)
-        Me.pbExitApplication.Name = "pbExitApplication"
-        Me.pbExitApplication.Size = New System.Drawing.Size(26, 27)
-        Me.pbExitApplication.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.pbExitApplication.TabIndex = 13
-        Me.pbExitApplication.TabStop = False
+        Me.pbClosePlayer.Image = My.Resources.ClosePlayer
+        Me.pbClosePlayer.Location = New System.Drawing.Point(200, 338)
+        Me.pbClosePlayer.Name = "pbClosePlayer"
+        Me.pbClosePlayer.Size = New System.Drawing.Size(26, 27)
+        Me.pbClosePlayer.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.pbClosePlayer.TabIndex = 13
+        Me.pbClosePlayer.TabStop = False
         '
         'pbBackward
         '
@@ -306,7 +306,7 @@ Partial Class Mp3PlayerControl
         Me.Controls.Add(Me.pbVolumUp)
         Me.Controls.Add(Me.pbVolumIcon)
         Me.Controls.Add(Me.pbTrack)
-        Me.Controls.Add(Me.pbExitApplication)
+        Me.Controls.Add(Me.pbClosePlayer)
         Me.Controls.Add(Me.pbBackward)
         Me.Controls.Add(Me.pbNextSong)
         Me.Controls.Add(Me.pbPreviousSong)
@@ -326,7 +326,7 @@ Partial Class Mp3PlayerControl
         CType(Me.pbVolumDown, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbVolumUp, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbVolumIcon, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.pbExitApplication, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbClosePlayer, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbBackward, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbNextSong, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbPreviousSong, System.ComponentModel.ISupportInitialize).EndInit()
@@ -355,7 +355,7 @@ Partial Class Mp3PlayerControl
     Friend WithEvents pbNextSong As System.Windows.Forms.PictureBox
     Friend WithEvents TimerAutoNext As System.Windows.Forms.Timer
     Friend WithEvents pbBackward As System.Windows.Forms.PictureBox
-    Friend WithEvents pbExitApplication As System.Windows.Forms.PictureBox
+    Friend WithEvents pbClosePlayer As System.Windows.Forms.PictureBox
     Friend WithEvents pbTrack As CalreTor.ProgressBarLabel
     Friend WithEvents pbVolumIcon As System.Windows.Forms.PictureBox
     Friend WithEvents pbVolumUp As System.Windows.Forms.PictureBox

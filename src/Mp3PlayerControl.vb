@@ -111,8 +111,8 @@ Public Class Mp3PlayerControl
             pbTrack.MinValue = 0.0R
             ' The duration in seconds is turned into a whole number for MaxValue, so 215.6 becomes
             ' 216.
-            Dim _Val As Integer = AxMp3Player.currentMedia.duration
-            pbTrack.MaxValue = _Val
+            Dim Seconds As Integer = AxMp3Player.currentMedia.duration
+            pbTrack.MaxValue = Seconds
             Call CollectInfo()
 
         ElseIf AxMp3Player.playState = WMPLib.WMPPlayState.wmppsReady Then
@@ -181,8 +181,8 @@ Public Class Mp3PlayerControl
     Private Sub TimerDuration_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerDuration.Tick
 
         pbTrack.lblTime.Text = AxMp3Player.Ctlcontrols.currentPositionString
-        Dim _Val As Integer = AxMp3Player.Ctlcontrols.currentPosition
-        pbTrack.value = _Val
+        Dim Seconds As Integer = AxMp3Player.Ctlcontrols.currentPosition
+        pbTrack.value = Seconds
 
         If ArtistString.Length > 17 Then
             ' Moves the last character to the front, so "ABCDEF" becomes "FABCDE". The field keeps
@@ -298,7 +298,7 @@ Public Class Mp3PlayerControl
 
     End Sub
 
-    Private Sub pbExitApplication_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbExitApplication.Click
+    Private Sub pbClosePlayer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbClosePlayer.Click
 
         Me.Dispose()
         DisplayForm.panelButoane.Visible = True

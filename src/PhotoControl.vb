@@ -2,7 +2,7 @@ Imports System.IO
 Public Class PhotoControl
     Dim Pather As String
     Dim Lister As New ListBox
-    Dim PhotosCount As Integer = 0
+    Dim LastPhotoIndex As Integer = 0
     Dim PhotoInteger As Integer = 0
     Private Sub PhotoControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         
@@ -13,7 +13,7 @@ Public Class PhotoControl
         DisplayForm.TimerLoad.Enabled = False
         Lister.Items.Clear()
         ' The list is empty until FileCollector fills it, even where the dialog is cancelled.
-        PhotosCount = -1
+        LastPhotoIndex = -1
         ' Must be reset before FileCollector runs, because it shows the item at this index.
         PhotoInteger = 0
         pbMain.Image = Nothing
@@ -48,9 +48,8 @@ Public Class PhotoControl
             End If
 
         Next
-        ' Holds the last valid index, not the number of photos: 5 photos give 4, an empty folder
-        ' gives -1, so Next never moves.
-        PhotosCount = Lister.Items.Count - 1
+        ' 5 photos give 4; an empty folder gives -1, so Next never moves.
+        LastPhotoIndex = Lister.Items.Count - 1
         If Lister.Items.Count > 0 Then
             pbMain.ImageLocation = Lister.Items.Item(PhotoInteger).ToString
         End If
@@ -66,7 +65,7 @@ Public Class PhotoControl
 
     Private Sub btnNextPhoto_Click(sender As Object, e As EventArgs) Handles btnNextPhoto.Click
         ' With an empty list 0 < -1 is false, so nothing is indexed.
-        If PhotoInteger < PhotosCount Then
+        If PhotoInteger < LastPhotoIndex Then
             PhotoInteger = PhotoInteger + 1
             pbMain.ImageLocation = Lister.Items(PhotoInteger).ToString
         End If

@@ -154,7 +154,7 @@ Public Class Mp3PlayerControlTests
 
     <Fact>
     Public Sub CloseReturnsToTheButtonBar()
-        Raise(music.pbExitApplication, "OnClick", EventArgs.Empty)
+        Raise(music.pbClosePlayer, "OnClick", EventArgs.Empty)
         Assert.True(music.IsDisposed)
         Assert.True(Forms.DisplayForm.panelButoane.Visible)
     End Sub
